@@ -139,6 +139,13 @@ Public MustInherit Class FormTest
         Return File.Exists(name) AndAlso New FileInfo(name).Length = bytes
     End Function
 
+    ''' <summary>True when one sound of this many bytes was played, and no other in two more seconds.</summary>
+    Protected Shared Function PlayedOnce(ByVal bytes As Integer) As Boolean
+        Dim heard As Boolean = Pump(Function() Played("sound.raw", bytes))
+        Pump(Function() False, 2)
+        Return heard AndAlso Directory.GetFiles(".", "sound.raw*").Length = 1
+    End Function
+
     Protected Shared Sub Click(ByVal label As Control)
         GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(label, {EventArgs.Empty})
     End Sub

@@ -53,9 +53,7 @@ Public Class JobTests
         WriteWav("start.wav", 4000, 1000)
         WriteTimeTable(T(-60) & vbTab & T(150) & vbTab & "A" & vbTab & "start.wav")
         Start()
-        Assert.True(Pump(Function() Played("sound.raw", 8000)))
-        Pump(Function() False, 2)
-        Assert.Equal(1, Directory.GetFiles(".", "sound.raw*").Length)
+        Assert.True(PlayedOnce(8000))
     End Sub
 
     <Fact>

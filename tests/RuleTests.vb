@@ -26,9 +26,7 @@ Public Class RuleTests
         Assert.Equal("B", form.LabelNext1.Text)
         Assert.StartsWith(Hm(150) & " - " & Hm(200) & " (in 2 min ", form.GroupBoxNext1.Text)
         Assert.Equal(Hm(330) & " - " & Hm(390) & " (in 5 min)", form.GroupBoxNext2.Text)
-        Assert.True(Pump(Function() Played("sound.raw", 6000)))
-        Pump(Function() False, 2)
-        Assert.Equal(1, Directory.GetFiles(".", "sound.raw*").Length)
+        Assert.True(PlayedOnce(6000))
     End Sub
 
     <Fact>
