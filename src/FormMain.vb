@@ -296,6 +296,8 @@ Public Class FormMain
                         ' Columns are start, end, name, then an optional start sound and an
                         ' optional end sound.
                         items = Line.Split(ControlChars.Tab)
+                        ' A row without a start, an end and a name, such as a line of spaces, is skipped.
+                        If items.Length < 3 OrElse Not IsDate(items(0)) OrElse Not IsDate(items(1)) Then Continue While
                         newEvent = New CEventData()
                         ' The offset is baked in at load time, so changing it needs a reload. A
                         ' reload also resets the played flags, and because the Now box is cleared

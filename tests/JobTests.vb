@@ -58,7 +58,7 @@ Public Class JobTests
 
     <Fact>
     Sub Job5_WarnsOfBadRowsAndStillLoadsThem()
-        WriteTimeTable(T(-60) & vbTab & T(150) & vbTab & "A", T(120) & vbTab & T(300) & vbTab & "B", T(400) & vbTab & T(350) & vbTab & "C")
+        WriteTimeTable(T(-60) & vbTab & T(150) & vbTab & "A", "   ", T(120) & vbTab & T(300) & vbTab & "B", T(400) & vbTab & T(350) & vbTab & "C")
         Dim form As FormMain = Start()
         Assert.Equal(2, Boxes.Count)
         Assert.StartsWith("Chehk Start Time: ", Boxes(0))
