@@ -342,13 +342,13 @@ Public Class FormMain
         Dim idx As Integer
         For idx = 0 To EventDatas.Count - 1
             If EventDatas(idx).EndTime < EventDatas(idx).StartTime Then
-                MsgBox("Chehk Start and End Time: " + Chr(&HD) + Chr(&HA) + EventDatas(idx).StartTime.ToString("HH:mm") + " " + EventDatas(idx).EndTime.ToString("HH:mm") + " " + EventDatas(idx).EventName)
+                MsgBox("Chehk Start and End Time: " + vbCrLf + EventDatas(idx).StartTime.ToString("HH:mm") + " " + EventDatas(idx).EndTime.ToString("HH:mm") + " " + EventDatas(idx).EventName)
             End If
             If idx > 0 Then
                 ' ShowEvent relies on sessions that are sorted and do not overlap, so a start
                 ' earlier than the previous end is reported.
                 If EventDatas(idx).StartTime < EventDatas(idx - 1).EndTime Then
-                    MsgBox("Chehk Start Time: " + Chr(&HD) + Chr(&HA) + EventDatas(idx - 1).StartTime.ToString("HH:mm") + " - " + EventDatas(idx - 1).EndTime.ToString("HH:mm") + " " + EventDatas(idx - 1).EventName + Chr(&HD) + Chr(&HA) + EventDatas(idx).StartTime.ToString("HH:mm") + " - " + EventDatas(idx).EndTime.ToString("HH:mm") + " " + EventDatas(idx).EventName)
+                    MsgBox("Chehk Start Time: " + vbCrLf + EventDatas(idx - 1).StartTime.ToString("HH:mm") + " - " + EventDatas(idx - 1).EndTime.ToString("HH:mm") + " " + EventDatas(idx - 1).EventName + vbCrLf + EventDatas(idx).StartTime.ToString("HH:mm") + " - " + EventDatas(idx).EndTime.ToString("HH:mm") + " " + EventDatas(idx).EventName)
                 End If
             End If
         Next
@@ -437,7 +437,7 @@ Public Class FormMain
 
         ' The download is not tried when no network interface is up.
         If NetworkInterface.GetIsNetworkAvailable() = False Then
-            MsgBox("インターネットに接続できません。" + Chr(&HD) + Chr(&HA) + "スケジュールダウンロード時はインターネットに接続してください。", MsgBoxStyle.Information)
+            MsgBox("インターネットに接続できません。" + vbCrLf + "スケジュールダウンロード時はインターネットに接続してください。", MsgBoxStyle.Information)
             Exit Sub
         End If
 
@@ -447,7 +447,7 @@ Public Class FormMain
             dn.DownloadFile("http://www.sytenix.example/TimeKeeper/data/" + eventCode + ".csv", "timeTableDL.csv")
 
         Catch ex As Exception
-            MsgBox("スケジュールのダウンロードに失敗しました。" + Chr(&HD) + Chr(&HA) + "ダウンロードコードを確認してください。", MsgBoxStyle.Critical)
+            MsgBox("スケジュールのダウンロードに失敗しました。" + vbCrLf + "ダウンロードコードを確認してください。", MsgBoxStyle.Critical)
         End Try
 
         ' A failed image download is ignored, and the form then runs without the sidebar.
