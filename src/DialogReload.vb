@@ -23,7 +23,7 @@ Public Class DialogReload
         Me.Close()
     End Sub
 
-    Private Sub CheckBox1_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles CheckBoxDownLoad.CheckedChanged
+    Private Sub CheckBoxDownLoad_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles CheckBoxDownLoad.CheckedChanged
         TextBoxCode1.Enabled = CheckBoxDownLoad.Checked
         TextBoxCode2.Enabled = CheckBoxDownLoad.Checked
     End Sub

@@ -16,7 +16,7 @@ Public Class FormMain
     Dim eventCode As String
 
     Dim PlaySound As New CPlaySound
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FormMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Dim ver As FileVersionInfo = FileVersionInfo.GetVersionInfo( _
         System.Reflection.Assembly.GetExecutingAssembly().Location)
