@@ -62,7 +62,6 @@ Public Class FormMain
         ' Building nowTime from a time-only string gives it the same date part as the time-only
         ' values CDate reads from the file, so the comparisons below work on time of day only.
         Dim nowTime As Date = CType(Now.Hour.ToString + ":" + Now.Minute.ToString + ":" + Now.Second.ToString, Date)
-        Dim timeSpan As Date
         Dim idx As Integer
 
 
@@ -71,11 +70,10 @@ Public Class FormMain
         For idx = 0 To EventDatas.Count - 1
             If (EventDatas(idx).StartTime <= nowTime) And (nowTime <= EventDatas(idx).EndTime) Then
                 'Now表示
-                timeSpan = New Date()
-                ' New Date() is midnight of day one, so adding the remaining TimeSpan gives a Date
+                ' Date.MinValue is midnight of day one, so adding the remaining TimeSpan gives a Date
                 ' whose Hour, Minute and Second read as the duration. For example, 1:05:30 left
                 ' shows as 65 min 30 sec. This only holds for gaps under 24 hours.
-                eventTime = timeSpan.Add(EventDatas(idx).EndTime - nowTime)
+                eventTime = Date.MinValue.Add(EventDatas(idx).EndTime - nowTime)
                 timeStr = EventDatas(idx).StartTime.ToString("HH:mm") + " - " + EventDatas(idx).EndTime.ToString("HH:mm") + " (" + (eventTime.Hour * 60 + eventTime.Minute).ToString + " min " + eventTime.Second.ToString + " sec)"
                 ' The text carries a seconds count, so this differs on nearly every tick. The
                 ' played flag, not this check, keeps the start sound to one play per load.
@@ -91,8 +89,7 @@ Public Class FormMain
 
                 '次表示
                 If EventDatas.Count > idx + 1 Then
-                    timeSpan = New Date()
-                    eventTime = timeSpan.Add(EventDatas(idx + 1).StartTime - nowTime)
+                    eventTime = Date.MinValue.Add(EventDatas(idx + 1).StartTime - nowTime)
                     timeStr = EventDatas(idx + 1).StartTime.ToString("HH:mm") + " - " + EventDatas(idx + 1).EndTime.ToString("HH:mm") + " (in " + (eventTime.Hour * 60 + eventTime.Minute).ToString + " min " + eventTime.Second.ToString + " sec)"
                     If GroupBoxNext1.Text <> timeStr Then
                         LabelNext1.Text = EventDatas(idx + 1).EventName
@@ -106,8 +103,7 @@ Public Class FormMain
                 End If
 
                 If EventDatas.Count > idx + 2 Then
-                    timeSpan = New Date()
-                    eventTime = timeSpan.Add(EventDatas(idx + 2).StartTime - nowTime)
+                    eventTime = Date.MinValue.Add(EventDatas(idx + 2).StartTime - nowTime)
                     ' The second upcoming box shows minutes only, so its text changes once a
                     ' minute rather than every second.
                     timeStr = EventDatas(idx + 2).StartTime.ToString("HH:mm") + " - " + EventDatas(idx + 2).EndTime.ToString("HH:mm") + " (in " + (eventTime.Hour * 60 + eventTime.Minute).ToString + " min)"
@@ -145,8 +141,7 @@ Public Class FormMain
 
                 End If
 
-                timeSpan = New Date()
-                eventTime = timeSpan.Add(EventDatas(idx).StartTime - nowTime)
+                eventTime = Date.MinValue.Add(EventDatas(idx).StartTime - nowTime)
                 timeStr = EventDatas(idx).StartTime.ToString("HH:mm") + " - " + EventDatas(idx).EndTime.ToString("HH:mm") + " (in " + (eventTime.Hour * 60 + eventTime.Minute).ToString + " min " + eventTime.Second.ToString + " sec)"
                 If Me.GroupBoxNext1.Text <> timeStr Then
                     LabelNext1.Text = EventDatas(idx).EventName
@@ -154,8 +149,7 @@ Public Class FormMain
                 End If
 
                 If EventDatas.Count > idx + 1 Then
-                    timeSpan = New Date()
-                    eventTime = timeSpan.Add(EventDatas(idx + 1).StartTime - nowTime)
+                    eventTime = Date.MinValue.Add(EventDatas(idx + 1).StartTime - nowTime)
                     timeStr = EventDatas(idx + 1).StartTime.ToString("HH:mm") + " - " + EventDatas(idx + 1).EndTime.ToString("HH:mm") + " (in " + (eventTime.Hour * 60 + eventTime.Minute).ToString + " min)"
                     If GroupBoxNext2.Text <> timeStr Then
                         LabelNext2.Text = EventDatas(idx + 1).EventName
