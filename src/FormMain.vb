@@ -126,7 +126,7 @@ Public Class FormMain
                     If (Me.GroupBoxNow.Text <> timeStr) Then
 
                         LabelNow.Text = EventDatas(idx - 1).EventName
-                        Me.GroupBoxNow.Text = EventDatas(idx - 1).StartTime.ToString("HH:mm") + " - " + EventDatas(idx - 1).EndTime.ToString("HH:mm")
+                        Me.GroupBoxNow.Text = timeStr
                         If Not EventDatas(idx - 1).EndSoundPlayed Then
                             PlaySound.SetSoundQ(EventDatas(idx - 1).EndSound)
                             EventDatas(idx - 1).EndSoundPlayed = True
