@@ -237,20 +237,20 @@ Public Class FormMain
         ' timeTableDL.csv becomes timeTableDL.png, which is the file GetTimeTableFile downloads.
         fileNamePic = fileName.Substring(0, fileName.Length - 4) + ".png"
 
-        Dim picWidth As Integer
+        Dim boxWidth As Integer
         If File.Exists(fileNamePic) Then
             Me.PictureBoxSideBar.Load(fileNamePic)
             Me.PictureBoxSideBar.Visible = True
             ' The group boxes are narrowed to leave room for the sidebar image when it is shown.
-            picWidth = Me.Width - 44 - Me.PictureBoxSideBar.Width
+            boxWidth = Me.Width - 44 - Me.PictureBoxSideBar.Width
         Else
             Me.PictureBoxSideBar.Visible = False
-            picWidth = Me.Width - 38
+            boxWidth = Me.Width - 38
         End If
         'change width
-        Me.GroupBoxNow.Width = picWidth
-        Me.GroupBoxNext1.Width = picWidth
-        Me.GroupBoxNext2.Width = picWidth
+        Me.GroupBoxNow.Width = boxWidth
+        Me.GroupBoxNext1.Width = boxWidth
+        Me.GroupBoxNext2.Width = boxWidth
 
 
         Dim newEvent As CEventData
