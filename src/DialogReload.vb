@@ -55,7 +55,7 @@ Public Class DialogReload
     ''' weighted 1. For "1234567": 12*3 + 16 = 52, and 10 - 2 = 8.
     ''' </summary>
     Function cd8(ByVal s As String) As Integer
-        Dim sum As Integer, i As Integer, cd As Integer
+        Dim sum As Integer, i As Integer
         For i = 2 To 6 Step 2
             sum += Mid(s, i, 1)
         Next i
@@ -66,8 +66,7 @@ Public Class DialogReload
         sum = sum Mod 10
         sum = 10 - sum
         ' Turns 10 back into 0 when the sum is already a multiple of 10.
-        cd = sum Mod 10
-        Return cd
+        Return sum Mod 10
     End Function
 
 End Class
