@@ -1,11 +1,11 @@
 ''' <summary>
-''' One test a job of the program (../shared/JOBS.md), through FormMain and its dialogs.
+''' One test for each thing the program does, through FormMain and its dialogs.
 ''' </summary>
 Public Class JobTests
     Inherits FormTest
 
     <Fact>
-    Sub Job1_StartRestoresTheSettingsAndTheClockTicks()
+    Sub Start_RestoresTheSettingsAndTheClockTicks()
         WriteTimeTable(T(-60) & vbTab & T(150) & vbTab & "A")
         Settings.FormPosX = -5000
         Settings.FormWidth = 900
@@ -20,7 +20,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Sub Job2_LoadsTheTitleTheRowsAndTheSidebar()
+    Sub TimeTable_LoadsTheTitleTheRowsAndTheSidebar()
         File.WriteAllText("timeTable.csv", "#技術講演会" & vbCrLf & T(-60) & vbTab & T(150) & vbTab & "開会" & vbCrLf, Text.Encoding.GetEncoding(932))
         Using image As New Bitmap(100, 325)
             image.Save("timeTable.png", Imaging.ImageFormat.Png)
@@ -34,7 +34,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Sub Job3_ShowsTheSessionUnderWayAndTheNextTwo()
+    Sub Clock_ShowsTheSessionUnderWayAndTheNextTwo()
         WriteTimeTable(T(-60) & vbTab & T(150) & vbTab & "A", T(210) & vbTab & T(270) & vbTab & "B", T(330) & vbTab & T(390) & vbTab & "C")
         Dim form As FormMain = Start()
         Assert.Equal("A", form.LabelNow.Text)
@@ -49,7 +49,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Sub Job4_PlaysTheStartSoundOnce()
+    Sub Session_PlaysItsStartSoundOnce()
         WriteWav("start.wav", 4000, 1000)
         WriteTimeTable(T(-60) & vbTab & T(150) & vbTab & "A" & vbTab & "start.wav")
         Start()
@@ -57,7 +57,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Sub Job5_WarnsOfBadRowsAndStillLoadsThem()
+    Sub TimeTableCheck_WarnsOfBadRowsAndStillLoadsThem()
         WriteTimeTable(T(-60) & vbTab & T(150) & vbTab & "A", "   ", T(120) & vbTab & T(300) & vbTab & "B", T(400) & vbTab & T(350) & vbTab & "C")
         Dim form As FormMain = Start()
         Assert.Equal(2, Boxes.Count)
@@ -69,7 +69,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Sub Job6_DelayShiftsEverySession()
+    Sub Delay_ShiftsEverySession()
         WriteTimeTable(T(-200) & vbTab & T(150) & vbTab & "A", T(210) & vbTab & T(270) & vbTab & "B")
         Dim form As FormMain = Start()
         WhenShown(Of DialogOffset)(Sub(d)
@@ -84,7 +84,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Sub Job7_DownloadsTheTimetableOfAnEventCode()
+    Sub EventCode_DownloadsItsTimetable()
         File.WriteAllText(Path.Combine(ServerFolder, "1234-5678.csv"), "#Downloaded" & vbCrLf & T(-60) & vbTab & T(150) & vbTab & "Remote" & vbCrLf)
         Using image As New Bitmap(100, 325)
             image.Save(Path.Combine(ServerFolder, "1234-5678.png"), Imaging.ImageFormat.Png)
@@ -107,7 +107,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Sub Job8_RemembersTheWindowAndTheDelayOnClose()
+    Sub Close_RemembersTheWindowAndTheDelay()
         WriteTimeTable(T(-60) & vbTab & T(150) & vbTab & "A")
         Dim form As FormMain = Start()
         form.Location = New Point(30, 40)
